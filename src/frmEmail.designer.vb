@@ -52,7 +52,7 @@ Partial Class frmEmail
         Me.cmdBut2.FlatStyle = System.Windows.Forms.FlatStyle.System
         Me.cmdBut2.Location = New System.Drawing.Point(280, 232)
         Me.cmdBut2.Name = "cmdBut2"
-        Me.cmdBut2.Size = New System.Drawing.Size(73, 21)
+        Me.cmdBut2.Size = New System.Drawing.Size(73, 23)
         Me.cmdBut2.TabIndex = 9
         Me.cmdBut2.Text = "Cancel"
         '
@@ -61,7 +61,7 @@ Partial Class frmEmail
         Me.cmdBut1.FlatStyle = System.Windows.Forms.FlatStyle.System
         Me.cmdBut1.Location = New System.Drawing.Point(202, 232)
         Me.cmdBut1.Name = "cmdBut1"
-        Me.cmdBut1.Size = New System.Drawing.Size(73, 21)
+        Me.cmdBut1.Size = New System.Drawing.Size(73, 23)
         Me.cmdBut1.TabIndex = 8
         Me.cmdBut1.Text = "OK"
         '

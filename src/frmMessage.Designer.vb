@@ -52,7 +52,7 @@ Partial Public Class frmMessage
         Me.cmdBut4.FlatStyle = System.Windows.Forms.FlatStyle.System
         Me.cmdBut4.Location = New System.Drawing.Point(228, 10)
         Me.cmdBut4.Name = "cmdBut4"
-        Me.cmdBut4.Size = New System.Drawing.Size(73, 21)
+        Me.cmdBut4.Size = New System.Drawing.Size(73, 23)
         Me.cmdBut4.TabIndex = 9
         Me.cmdBut4.Text = "Button4"
         '
@@ -61,7 +61,7 @@ Partial Public Class frmMessage
         Me.cmdBut3.FlatStyle = System.Windows.Forms.FlatStyle.System
         Me.cmdBut3.Location = New System.Drawing.Point(156, 10)
         Me.cmdBut3.Name = "cmdBut3"
-        Me.cmdBut3.Size = New System.Drawing.Size(73, 21)
+        Me.cmdBut3.Size = New System.Drawing.Size(73, 23)
         Me.cmdBut3.TabIndex = 8
         Me.cmdBut3.Text = "Button3"
         '
@@ -70,7 +70,7 @@ Partial Public Class frmMessage
         Me.cmdBut2.FlatStyle = System.Windows.Forms.FlatStyle.System
         Me.cmdBut2.Location = New System.Drawing.Point(82, 10)
         Me.cmdBut2.Name = "cmdBut2"
-        Me.cmdBut2.Size = New System.Drawing.Size(73, 21)
+        Me.cmdBut2.Size = New System.Drawing.Size(73, 23)
         Me.cmdBut2.TabIndex = 7
         Me.cmdBut2.Text = "Button2"
         '
@@ -79,7 +79,7 @@ Partial Public Class frmMessage
         Me.cmdBut1.FlatStyle = System.Windows.Forms.FlatStyle.System
         Me.cmdBut1.Location = New System.Drawing.Point(10, 10)
         Me.cmdBut1.Name = "cmdBut1"
-        Me.cmdBut1.Size = New System.Drawing.Size(73, 21)
+        Me.cmdBut1.Size = New System.Drawing.Size(73, 23)
         Me.cmdBut1.TabIndex = 6
         Me.cmdBut1.Text = "Button1"
         '
