@@ -9,4 +9,13 @@ Public Class WebInstance
         m_BodyText = pBody
 
     End Sub
+
+    ''' <summary>
+    ''' Posts the body to the support service at the host program's appSettings key SupportEmailUrl.
+    ''' </summary>
+    Public Sub Send()
+        Using client As New WebClient
+            client.UploadString(ConfigurationManager.AppSettings("SupportEmailUrl"), m_BodyText)
+        End Using
+    End Sub
 End Class

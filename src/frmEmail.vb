@@ -8,6 +8,9 @@ Public Class frmEmail
     End Sub
 
     Private Sub cmdBut1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdBut1.Click
+        Dim aWebInstance As New WebInstance(txtBody.Text)
+        aWebInstance.Send()
+        Me.Close()
     End Sub
 
     ''' <summary>

@@ -103,4 +103,49 @@ Public Class MessageBoxTests
         Assert.Equal(0, CType(createParams.GetValue(box), CreateParams).ExStyle And Mirroring)
     End Sub
 
+    <Fact>
+    Public Sub EmailSendsTheNoteAndMessageToSupportOnOkAndNothingOnCancel()
+        Dim listener As New HttpListener()
+        listener.Prefixes.Add(ConfigurationManager.AppSettings("SupportEmailUrl"))
+        listener.Start()
+        Dim received = Task.Run(Function()
+                                    Dim context = listener.GetContext()
+                                    Dim text = New StreamReader(context.Request.InputStream).ReadToEnd()
+                                    context.Response.Close()
+                                    Return text
+                                End Function)
+        For Each choice In {"cmdBut2", "cmdBut1"}
+            Dim box As New frmMessage()
+            Dim shown As String = Nothing
+            Dim closed = False
+            Dim reply As New Timer With {.Interval = 50}
+            ' frmEmail is modal over the message box, so it is answered from the message loop.
+            AddHandler reply.Tick, Sub()
+                                       Dim mail = Application.OpenForms.OfType(Of frmEmail)().FirstOrDefault()
+                                       If mail Is Nothing OrElse Not mail.Visible Then Return
+                                       reply.Stop()
+                                       Dim body = Find(mail, "txtBody")
+                                       shown = body.Text
+                                       body.Text = "Twice today." & body.Text
+                                       AddHandler mail.FormClosing, Sub() closed = True
+                                       CType(Find(mail, choice), Button).PerformClick()
+                                       ' A dialog that its button left open is closed here, so the test fails instead of hanging.
+                                       If Not closed Then
+                                           mail.Close()
+                                           closed = False
+                                       End If
+                                   End Sub
+            reply.Start()
+            Assert.Equal(frmMessage.Msg_Buttons.CANCEL, Ask(box, Sub() Return, Sub() CType(Find(box, "cmdBut2"), Button).PerformClick(), _
+                "Disk is full.", frmMessage.Msg_IconType.CRITICAL, frmMessage.Msg_ButtonType.OK, email:=True))
+            Assert.True(closed)
+            Assert.Matches("^\s+-+\r\nDate: .+\r\n\r\nDisk is full\.\r\n-+\r\n$", shown)
+            Assert.Equal(choice = "cmdBut1", received.Wait(If(choice = "cmdBut1", 5000, 200)))
+        Next
+        Assert.Equal("Twice today." & vbCrLf, received.Result.Substring(0, 14))
+        listener.Stop()
+        Dim lost As New WebInstance("lost")
+        Assert.Throws(Of WebException)(Sub() lost.Send())
+    End Sub
+
 End Class
