@@ -112,6 +112,7 @@ Public Class MessageBoxTests
                                     Dim context = listener.GetContext()
                                     Dim text = New StreamReader(context.Request.InputStream).ReadToEnd()
                                     context.Response.Close()
+                                    Assert.Equal("text/plain; charset=utf-8", context.Request.ContentType)
                                     Return text
                                 End Function)
         For Each choice In {"cmdBut2", "cmdBut1"}
@@ -126,7 +127,7 @@ Public Class MessageBoxTests
                                        reply.Stop()
                                        Dim body = Find(mail, "txtBody")
                                        shown = body.Text
-                                       body.Text = "Twice today." & body.Text
+                                       body.Text = "Deux fois déjà." & body.Text
                                        AddHandler mail.FormClosing, Sub() closed = True
                                        CType(Find(mail, choice), Button).PerformClick()
                                        ' A dialog that its button left open is closed here, so the test fails instead of hanging.
@@ -142,7 +143,7 @@ Public Class MessageBoxTests
             Assert.Matches("^\s+-+\r\nDate: .+\r\n\r\nDisk is full\.\r\n-+\r\n$", shown)
             Assert.Equal(choice = "cmdBut1", received.Wait(If(choice = "cmdBut1", 5000, 200)))
         Next
-        Assert.Equal("Twice today." & vbCrLf, received.Result.Substring(0, 14))
+        Assert.StartsWith("Deux fois déjà." & vbCrLf, received.Result)
         listener.Stop()
         Dim lost As New WebInstance("lost")
         Assert.Throws(Of WebException)(Sub() lost.Send())
