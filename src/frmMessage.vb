@@ -251,14 +251,15 @@ Partial Public Class frmMessage
         End If
 
 
-        ' Auto Height of FORM always the same
+        ' Auto Height of FORM: it grows only when the wrapped text needs more lines than fit
 
         Me.Width = nNewWidth
 
-        ' The form height is never changed here, so the label only gets the space down to 5 px
-        ' above the button panel.
+        ' The label gets the space down to 5 px above the button panel.
         lblMessage.Height = panelButtons.Top - lblMessage.Top - 5
         lblMessage.Width = nNewWidth - lblMessage.Left - 50
+        Me.Height += Math.Max(0, lblMessage.GetPreferredSize(New Size(lblMessage.Width, 0)).Height - lblMessage.Height)
+        lblMessage.Height = panelButtons.Top - lblMessage.Top - 5
 
 
         ' Captions are set only for the buttons that will be shown.
@@ -298,6 +299,7 @@ Partial Public Class frmMessage
             End If
         Next
         Me.ShowDialog()
+        t.Dispose()
 
         ' Zero means no button set a result, as when the dialog is closed from the title bar or
         ' after the Email button, which also closes it. Both of these return CANCEL.
@@ -340,6 +342,7 @@ Partial Public Class frmMessage
                     aFrmMail.txtBody.Text = vbCrLf & vbCrLf & vbCrLf & "--------------------------------------------" & vbCrLf & _
                         "Date: " & Date.Now & vbCrLf & vbCrLf & msMsgText & vbCrLf & "--------------------------------------------" & vbCrLf
                     aFrmMail.ShowDialog()
+                    aFrmMail.Dispose()
                 End If
             Case Msg_ButtonType.OK_CANCEL
                 If nButtonIndex = 1 Then

@@ -88,6 +88,7 @@ Public Class MessageBoxTests
                         Assert.Equal(650, box.Width)
                         Assert.Equal(650 - label.Left - 50, label.Width)
                         Assert.True(label.PreferredWidth > label.Width)
+                        Assert.True(label.GetPreferredSize(New Size(label.Width, 0)).Height <= label.Height)
                     End Sub
         Assert.Equal(frmMessage.Msg_Buttons.CANCEL, Ask(box, sized, AddressOf box.Close, text, frmMessage.Msg_IconType.INFORMATION, frmMessage.Msg_ButtonType.YES_NO, lngBased:=False))
     End Sub
