@@ -102,7 +102,7 @@ Partial Public Class frmMessage
              Optional ByVal bShowEmailOption As Boolean = False) As Msg_Buttons
 
 
-        ' Item 2 Message text
+        ' Message text
         msMsgText = sMsgText
 
 
@@ -112,7 +112,7 @@ Partial Public Class frmMessage
         cmdBut3.Visible = False
         cmdBut4.Visible = False
 
-        ' Item 1 Button Type
+        ' Button Type
         meMsgButtonType = eButtonType
 
 
@@ -127,7 +127,7 @@ Partial Public Class frmMessage
         sYesToAll = sYesToAll_ToolTip
 
 
-        ' Item 0 Icon Type
+        ' Icon Type
         meMsgIconType = eIconType
         ' Image indexes must follow the order of the images in ImageList1: critical, exclamation,
         ' information, question.
@@ -162,7 +162,7 @@ Partial Public Class frmMessage
         Dim nCurrentButton As Integer
         Dim defBut1Name, defBut2Name, defBut3Name, defBut4Name As String
         Dim t As New ToolTip
-        ' Item 3 Set buttons labels
+        ' Set buttons labels
         Select Case meMsgButtonType
             Case Msg_ButtonType.DONE
                 nCurrentButton = 1
