@@ -106,7 +106,7 @@ Partial Public Class frmMessage
         msMsgText = sMsgText
 
 
-        ' Hide every button first. Only the first nCurrentButton buttons are shown again below.
+        ' Hide every button first. Only the first nButtonCount buttons are shown again below.
         cmdBut1.Visible = False
         cmdBut2.Visible = False
         cmdBut3.Visible = False
@@ -159,35 +159,35 @@ Partial Public Class frmMessage
         Dim nWidth As Integer
         Dim nNewWidth As Integer
 
-        Dim nCurrentButton As Integer
+        Dim nButtonCount As Integer
         Dim defBut1Name, defBut2Name, defBut3Name, defBut4Name As String
         Dim t As New ToolTip
         ' Set buttons labels
         Select Case meMsgButtonType
             Case Msg_ButtonType.DONE
-                nCurrentButton = 1
+                nButtonCount = 1
                 defBut1Name = "Done"
                 t.SetToolTip(Me.cmdBut1, sDone)
 
             Case Msg_ButtonType.OK
-                nCurrentButton = 1
+                nButtonCount = 1
                 defBut1Name = "OK"
                 t.SetToolTip(Me.cmdBut1, sOK)
                 ' The Email button is offered only with the OK layout and always takes the second
                 ' slot.
                 If bShowEmailOption Then
-                    nCurrentButton = 2
+                    nButtonCount = 2
                     defBut2Name = "Email"
                     t.SetToolTip(Me.cmdBut2, sEmail)
                 End If
             Case Msg_ButtonType.OK_CANCEL
-                nCurrentButton = 2
+                nButtonCount = 2
                 defBut1Name = "OK"
                 defBut2Name = "Cancel"
                 t.SetToolTip(Me.cmdBut1, sOK)
                 t.SetToolTip(Me.cmdBut2, sCancel)
             Case Msg_ButtonType.OK_CANCEL_APPLY
-                nCurrentButton = 3
+                nButtonCount = 3
                 defBut1Name = "OK"
                 defBut2Name = "Cancel"
                 defBut3Name = "Apply"
@@ -195,7 +195,7 @@ Partial Public Class frmMessage
                 t.SetToolTip(Me.cmdBut2, sCancel)
                 t.SetToolTip(Me.cmdBut3, sApply)
             Case Msg_ButtonType.OK_CANCEL_RETRY
-                nCurrentButton = 3
+                nButtonCount = 3
                 defBut1Name = "OK"
                 defBut2Name = "Cancel"
                 defBut3Name = "Retry"
@@ -203,13 +203,13 @@ Partial Public Class frmMessage
                 t.SetToolTip(Me.cmdBut2, sCancel)
                 t.SetToolTip(Me.cmdBut3, sRetry)
             Case Msg_ButtonType.YES_NO
-                nCurrentButton = 2
+                nButtonCount = 2
                 defBut1Name = "Yes"
                 defBut2Name = "No"
                 t.SetToolTip(Me.cmdBut1, sYes)
                 t.SetToolTip(Me.cmdBut2, sNo)
             Case Msg_ButtonType.YES_NO_CANCEL
-                nCurrentButton = 3
+                nButtonCount = 3
                 defBut1Name = "Yes"
                 defBut2Name = "No"
                 defBut3Name = "Cancel"
@@ -217,7 +217,7 @@ Partial Public Class frmMessage
                 t.SetToolTip(Me.cmdBut2, sNo)
                 t.SetToolTip(Me.cmdBut3, sCancel)
             Case Msg_ButtonType.YES_YESTOALL_NO_CANCEL
-                nCurrentButton = 4
+                nButtonCount = 4
                 defBut1Name = "Yes"
                 defBut2Name = "Yes To All"
                 defBut3Name = "No"
@@ -240,7 +240,7 @@ Partial Public Class frmMessage
         Dim nMinFormWidthByButtonCount As Integer
         ' Narrowest form that fits the button row: 73 px per button, 6 px between buttons and 10
         ' px margin on each side. For 4 buttons that is 4*73 + 3*6 + 20 = 330.
-        nMinFormWidthByButtonCount = (nCurrentButton * 73) + ((nCurrentButton - 1) * 6) + 10 + 10
+        nMinFormWidthByButtonCount = (nButtonCount * 73) + ((nButtonCount - 1) * 6) + 10 + 10
         nNewWidth = IIf(nNewWidth < nMinFormWidthByButtonCount, nMinFormWidthByButtonCount, nNewWidth)
 
         ' Caps the form at 650 px. The label then gets narrower so its text wraps instead of
@@ -263,7 +263,7 @@ Partial Public Class frmMessage
 
 
         ' Captions are set only for the buttons that will be shown.
-        Select Case nCurrentButton
+        Select Case nButtonCount
             Case 1
                 cmdBut1.Text = defBut1Name
             Case 2
@@ -280,7 +280,7 @@ Partial Public Class frmMessage
                 cmdBut4.Text = defBut4Name
         End Select
 
-        For i = 1 To nCurrentButton
+        For i = 1 To nButtonCount
             If i = 1 Then
                 ' Centres the row in the panel. The row width includes both 10 px margins, so
                 ' adding 10 skips the left margin. For a 330 px panel with 4 buttons: 165 - 165 +
