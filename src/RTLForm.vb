@@ -43,10 +43,9 @@ Public Class RTLForm
 
     Protected Overrides ReadOnly Property CreateParams() As CreateParams
         Get
-            Dim cp As CreateParams = New CreateParams
             ' Taking the base CreateParams keeps the existing styles, so the mirroring bits are
             ' added on top of them.
-            cp = MyBase.CreateParams
+            Dim cp As CreateParams = MyBase.CreateParams
             If Mirrored() = True Then
                 ' For an MDI child the parent window is mirrored too; a zero parent handle is
                 ' skipped.
