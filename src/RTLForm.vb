@@ -12,7 +12,7 @@ Public Class RTLForm
     Const WS_EX_NOINHERITLAYOUT As Integer = &H100000 ' Disable inheritence of mirroring by children
     Const GWL_EXSTYLE As Integer = -20
 
-    Dim _RTL As RightToLeft
+    Dim _RTL As Boolean
 
     Declare Auto Function GetWindowLong Lib "User32.dll" Alias "GetWindowLongA" (ByVal hWnd As IntPtr, _
         ByVal index As Integer) As Integer
